@@ -1,0 +1,59 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainMenue As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DateiToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BeendenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HilfeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InfoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents FollowOnProt As System.Windows.Forms.DataGridView
+    Friend WithEvents lblTime As System.Windows.Forms.Label
+    Friend WithEvents lblAirport As System.Windows.Forms.Label
+    Friend WithEvents lblLicense As System.Windows.Forms.Label
+    Friend WithEvents AktualisierungAnfordernToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FlightPlans As System.Windows.Forms.DataGridView
+    Friend WithEvents DateiToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EinstellungenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BeendenToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnzeigeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlleFPLDesTagesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NurAktiveFPLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AnzeigeInLokalzeitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnzeigeInUTCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StandardSortierungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HilfeToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents InfoToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SendTime As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Callsign As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents MsgType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Departure As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Departure_Name As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Destination As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Destination_Name As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents VFRFlugpläneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VFRFlugplanÖffnenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VFRFlugplanSchließenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DemoModusToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AktualisiereProtokollToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSR_SS As System.Windows.Forms.Label
+    Friend WithEvents AnzeigeSRSSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnzeigeBMCTECETToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents toolLastUpdate As System.Windows.Forms.ToolTip
+
+End Class
