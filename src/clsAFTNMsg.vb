@@ -772,3 +772,23 @@ Class clsAFTNMsg
     End Enum
 
 End Class
+
+''' <summary>
+''' Thrown by clsAFTNMsg.SendMessage when a check fails; SendMessage turns it into ErrorCode.
+''' </summary>
+Class AFTNErrorException
+    Inherits Exception
+
+    Private nAFTNErrorCode As clsAFTNMsg.ErrorCodes
+
+    Sub New(ByVal nCode As clsAFTNMsg.ErrorCodes)
+        MyBase.New("AFTN-Fehler " & CInt(nCode))
+        nAFTNErrorCode = nCode
+    End Sub
+
+    ReadOnly Property AFTNErrorCode() As clsAFTNMsg.ErrorCodes
+        Get
+            Return nAFTNErrorCode
+        End Get
+    End Property
+End Class

@@ -24,6 +24,51 @@ Partial Friend Class frmMain
     Dim cLoginPW As String
     Dim bPasswordOK As Boolean
     Dim cStartupColInfo As String
+    Dim cStartupWindowPos As String
+    Dim nErrorCounter As Integer
+    Dim xAFTNClient As clsAFTNMsg
+
+    Friend ReadOnly Property AFTNClient() As clsAFTNMsg
+        Get
+            Return xAFTNClient
+        End Get
+    End Property
+
+    Friend ReadOnly Property LocalICAO() As String
+        Get
+            Return cLocalICAO
+        End Get
+    End Property
+
+    Friend ReadOnly Property DispUTC() As Boolean
+        Get
+            Return bDispUTC
+        End Get
+    End Property
+
+    Friend ReadOnly Property SystemDateTime() As Date
+        Get
+            Return dSystemDateTime
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Set by frmSettings with the new password hash; EinstellungenToolStripMenuItem_Click sends it.
+    ''' </summary>
+    Friend WriteOnly Property NewPW() As String
+        Set(value As String)
+            cNewPasswort = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Set by the splash once the password is right or the demo is started; polling waits for it.
+    ''' </summary>
+    Friend WriteOnly Property PasswortOK() As Boolean
+        Set(value As Boolean)
+            bPasswordOK = value
+        End Set
+    End Property
 
 
     Dim dLastUpdate As Date
@@ -55,6 +100,37 @@ Partial Friend Class frmMain
     ''' Acts only when the item ends up checked; unchecking it leaves the filter and the grid as
     ''' they are.
     ''' </summary>
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        FlightLOCK = New Object : TimerLOCK = New Object : AftnLOCK = New Object
+        xFlightList = New Dictionary(Of String, FPLM.QueryResultFM_Flight)
+        ' Ticks every second for the clock label; InitForm_Final starts it.
+        aTimer = New Timers.Timer(1000)
+        cNewPasswort = ""
+        ' The same defaults as the checked menu items: Nur aktive FPL, Kein Länderfilter,
+        ' Alternates einblenden.
+        bShowAllFPL = False : bALTNFilter = True : nCountryFilter = 0
+        dLastUpdate = DateSerial(1899, 12, 30)
+        cLocalMAC = GetMacAddress()
+        FPLQuery = GetFPLM_Client()
+    End Sub
+
+    ''' <summary>
+    ''' The licence key is the first command-line argument; without one the program starts in demo
+    ''' mode. The threads start once the window is shown, so their Invoke calls reach the UI thread.
+    ''' </summary>
+    Private Sub frmMain_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
+        If My.Application.CommandLineArgs.Count = 0 Then
+            DemoModusToolStripMenuItem_Click(DemoModusToolStripMenuItem, EventArgs.Empty)
+            Exit Sub
+        End If
+        cLicense = My.Application.CommandLineArgs(0)
+        bRequestFollowOn = True
+        xSplashThread = New Threading.Thread(Sub() ShowSplash(""))
+        xSplashThread.Start()
+        xThread = New Threading.Thread(Sub() InitForm())
+        xThread.Start()
+    End Sub
+
     Private Sub NoALTNMenuItem_Click(sender As Object, e As EventArgs) Handles NoALTNMenuItem.Click
         ' Choosing this item unchecks the other one; bALTNFilter is False only through this item.
         If NoALTNMenuItem.CheckState = CheckState.Checked Then

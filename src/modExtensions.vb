@@ -1,4 +1,5 @@
 Module modExtensions
+    <Runtime.CompilerServices.Extension()>
     Public Function RealContains(cString As String, cContain As String) As Boolean
         If cContain Is Nothing Then Return False
         If cString Is Nothing Then Return False

@@ -214,6 +214,7 @@ Namespace FPLM
 
     Partial Public Class FPLUpdate
         Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
 
     End Class
@@ -224,6 +225,7 @@ Namespace FPLM
 
     Partial Public Class Line
         Implements System.ComponentModel.INotifyPropertyChanged
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     End Class
 

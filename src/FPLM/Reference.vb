@@ -1135,6 +1135,32 @@ Namespace FPLM
         End Property
     End Class
     
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ServiceModel.ServiceContractAttribute([Namespace]:="https://flightplans.example/", ConfigurationName:="FPLM.fplm_v10Soap")>  _
+    Public Interface fplm_v10Soap
+        
+        <System.ServiceModel.OperationContractAttribute(Action:="https://flightplans.example/InitializeRequest", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function InitializeRequest(ByVal cLicenseKey As String, ByVal cWorkstationKey As String, ByVal cVersion As String) As FPLM_Client.FPLM.InitializeReply
+        
+        <System.ServiceModel.OperationContractAttribute(Action:="https://flightplans.example/FollowOnMessage", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function FollowOnMessage(ByVal cLicenseKey As String, ByVal cWorkstationKey As String, ByVal cMsgType As String, ByVal cCallsign As String, ByVal cDeparture As String, ByVal cDeparture_Name As String, ByVal cDestination As String, ByVal cDestination_Name As String, ByVal dFPLTime As Date, ByVal dDOF As Date, ByVal cIFPLId As String, ByVal cConfirmationCode As String) As Boolean
+        
+        <System.ServiceModel.OperationContractAttribute(Action:="https://flightplans.example/ErrorProtocol", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Sub ErrorProtocol(ByVal cLicenseKey As String, ByVal cWorkstationKey As String, ByVal cMessage As String)
+        
+        <System.ServiceModel.OperationContractAttribute(Action:="https://flightplans.example/SetUserParameter", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function SetUserParameter(ByVal cLicenseKey As String, ByVal cWorkstationKey As String, ByVal cParameter As String, ByVal cValue As String) As Boolean
+        
+        <System.ServiceModel.OperationContractAttribute(Action:="https://flightplans.example/QueryFM_List", ReplyAction:="*"),  _
+         System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true)>  _
+        Function QueryFM_List(ByVal cLicenseKey As String, ByVal cWorkstationKey As String, ByVal dLastUpdate As Date, ByVal bRequestFollowOn As Boolean) As FPLM_Client.FPLM.QueryResultFM
+    End Interface
+    
     ''' <summary>
     ''' Each method is a synchronous, blocking SOAP call on the ClientBase channel. The proxy keeps
     ''' no state of its own, which is why every call passes the license and workstation keys again.
