@@ -131,6 +131,14 @@ Partial Friend Class frmMain
         xThread.Start()
     End Sub
 
+    ''' <summary>
+    ''' The program ends with its main window. Under Mono, Application.Exit called inside a modal
+    ''' dialog (the splash) ends only that dialog's message loop; this ends the main loop too.
+    ''' </summary>
+    Private Sub frmMain_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        Application.ExitThread()
+    End Sub
+
     Private Sub NoALTNMenuItem_Click(sender As Object, e As EventArgs) Handles NoALTNMenuItem.Click
         ' Choosing this item unchecks the other one; bALTNFilter is False only through this item.
         If NoALTNMenuItem.CheckState = CheckState.Checked Then
@@ -163,6 +171,62 @@ Partial Friend Class frmMain
                 End SyncLock
             End If
 
+        End If
+    End Sub
+
+    Private Sub ALTNMenuItem_Click(sender As Object, e As EventArgs) Handles ALTNMenuItem.Click
+        If ALTNMenuItem.CheckState = CheckState.Checked Then
+            NoALTNMenuItem.CheckState = CheckState.Unchecked
+            SyncLock FlightLOCK
+                If bShowAllFPL Then
+                    dLastUpdate = DateSerial(1999, 12, 30)
+                Else
+                    dLastUpdate = DateSerial(1899, 12, 30)
+                End If
+                bALTNFilter = True
+                xFlightList.Clear()
+                FlightPlans.Rows.Clear()
+            End SyncLock
+            SyncLock TimerLOCK
+                dNextPoll = Now.AddSeconds(0)
+            End SyncLock
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' "Alle FPL des Tages" and "Nur aktive FPL" set bShowAllFPL; one of the two stays checked.
+    ''' </summary>
+    Private Sub AlleFPLDesTagesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AlleFPLDesTagesToolStripMenuItem.Click
+        If AlleFPLDesTagesToolStripMenuItem.CheckState = CheckState.Checked Then
+            NurAktiveFPLToolStripMenuItem.CheckState = CheckState.Unchecked
+            SyncLock FlightLOCK
+                bShowAllFPL = True
+                dLastUpdate = DateSerial(1999, 12, 30)
+                xFlightList.Clear()
+                FlightPlans.Rows.Clear()
+            End SyncLock
+            SyncLock TimerLOCK
+                dNextPoll = Now.AddSeconds(0)
+            End SyncLock
+        Else
+            AlleFPLDesTagesToolStripMenuItem.CheckState = CheckState.Checked
+        End If
+    End Sub
+
+    Private Sub NurAktiveFPLToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NurAktiveFPLToolStripMenuItem.Click
+        If NurAktiveFPLToolStripMenuItem.CheckState = CheckState.Checked Then
+            AlleFPLDesTagesToolStripMenuItem.CheckState = CheckState.Unchecked
+            SyncLock FlightLOCK
+                bShowAllFPL = False
+                dLastUpdate = DateSerial(1899, 12, 30)
+                xFlightList.Clear()
+                FlightPlans.Rows.Clear()
+            End SyncLock
+            SyncLock TimerLOCK
+                dNextPoll = Now.AddSeconds(0)
+            End SyncLock
+        Else
+            NurAktiveFPLToolStripMenuItem.CheckState = CheckState.Checked
         End If
     End Sub
 
@@ -516,6 +580,10 @@ Partial Friend Class frmMain
         SyncLock TimerLOCK
             dNextPoll = Now.AddSeconds(0)
         End SyncLock
+    End Sub
+
+    Private Sub BeendenToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles BeendenToolStripMenuItem1.Click
+        Application.Exit()
     End Sub
 
     Private Sub EinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EinstellungenToolStripMenuItem.Click

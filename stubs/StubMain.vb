@@ -3,7 +3,7 @@
 Imports System.IO
 Imports System.Security.Cryptography.X509Certificates
 
-Module StubMain
+Public Module StubMain
     Public Const CERTIFICATE As String = "/var/lib/fplm-stubs/localhost.pfx"
 
     ''' <summary>
