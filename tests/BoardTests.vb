@@ -18,6 +18,8 @@ Public Class BoardTests
     End Function
 
     Friend Shared Function OpenDetails(ByVal xMain As frmMain, ByVal cEintrag As String, ByVal cColumn As String) As frmFPLInfo
+        ' The clock tick fills the DEP/ARR button's Tag after a poll.
+        WaitFor(Function() Cell(xMain, cEintrag, "SendDEPARR").Tag IsNot Nothing)
         OnUI(xMain, Sub() CallPrivate(xMain, "FlightPlans_CellClick", xMain.FlightPlans,
                                       New DataGridViewCellEventArgs(xMain.FlightPlans.Columns(cColumn).Index, Row(xMain, cEintrag).Index)))
         WaitFor(Function() Find(Of frmFPLInfo)() IsNot Nothing)

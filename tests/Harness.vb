@@ -69,8 +69,14 @@ Friend Module Harness
         If xUiThread Is Nothing Then Return
         Dim xMain As frmMain = Find(Of frmMain)()
         If xMain IsNot Nothing Then
+            ' No poll of this program may still be under way when the next test's program runs.
             Dim xTimer As Timers.Timer = CType(GetMember(xMain, "_aTimer"), Timers.Timer)
             If xTimer IsNot Nothing Then xTimer.Dispose()
+            Thread.Sleep(1500)
+            For Each cThread As String In {"xThread", "xOtherThread"}
+                Dim xThread As Thread = CType(GetMember(xMain, cThread), Thread)
+                If xThread IsNot Nothing Then xThread.Join(30000)
+            Next
             Try
                 xMain.BeginInvoke(Sub() Application.Exit())
             Catch ex As InvalidOperationException
