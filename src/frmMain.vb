@@ -133,10 +133,13 @@ Partial Friend Class frmMain
 
     ''' <summary>
     ''' The program ends with its main window. Under Mono, Application.Exit called inside a modal
-    ''' dialog (the splash) ends only that dialog's message loop; this ends the main loop too.
+    ''' dialog (the splash) ends only that dialog's message loop, and the main loop waits on for a
+    ''' quit addressed to the window that is gone; once the UI thread is idle, this ends it.
     ''' </summary>
     Private Sub frmMain_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
-        Application.ExitThread()
+        Dim xUIThread As Threading.Thread = Threading.Thread.CurrentThread
+        My.Application.ApplicationContext.MainForm = Nothing
+        AddHandler Application.Idle, Sub() If Threading.Thread.CurrentThread Is xUIThread Then Application.ExitThread()
     End Sub
 
     Private Sub NoALTNMenuItem_Click(sender As Object, e As EventArgs) Handles NoALTNMenuItem.Click

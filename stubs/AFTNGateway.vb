@@ -20,6 +20,7 @@ Public Class AFTNGateway
         Outbox = cOutbox
         Directory.CreateDirectory(Outbox)
         xListener = New TcpListener(IPAddress.Loopback, nPort)
+        xListener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         xListener.Start()
         Console.WriteLine("AFTN: Telegramme werden abgelegt in " & Outbox)
         Dim xThread As New Threading.Thread(AddressOf AcceptLoop)

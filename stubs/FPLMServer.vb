@@ -35,6 +35,7 @@ Public Class FPLMServer
         xCertificate = xCert
         LoadFlights(cFlightFile)
         xListener = New TcpListener(IPAddress.Loopback, nPort)
+        xListener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         xListener.Start()
         Dim xThread As New Threading.Thread(AddressOf AcceptLoop)
         xThread.IsBackground = True

@@ -17,6 +17,7 @@ Friend Module Harness
     Public SaveAs As String
     Private xCertificate As X509Certificate2
     Private xUiThread As Thread
+    Private xProgram As frmMain
 
     ''' <summary>
     ''' A fresh FPLM stand-in (its flights relative to now) for each start; the gateway once.
@@ -46,7 +47,8 @@ Friend Module Harness
         xUiThread.SetApartmentState(ApartmentState.STA)
         xUiThread.Start()
         WaitFor(Function() Find(Of frmMain)() IsNot Nothing AndAlso Find(Of frmMain)().Visible)
-        Return Find(Of frmMain)()
+        xProgram = Find(Of frmMain)()
+        Return xProgram
     End Function
 
     ''' <summary>
@@ -67,7 +69,7 @@ Friend Module Harness
 
     Public Sub EndProgram()
         If xUiThread Is Nothing Then Return
-        Dim xMain As frmMain = Find(Of frmMain)()
+        Dim xMain As frmMain = xProgram
         If xMain IsNot Nothing Then
             ' No poll of this program may still be under way when the next test's program runs.
             Dim xTimer As Timers.Timer = CType(GetMember(xMain, "_aTimer"), Timers.Timer)

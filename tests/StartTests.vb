@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports FPLM_Client.FPLM
 
 Public Class StartTests
@@ -34,5 +35,53 @@ Public Class StartTests
                         Assert.True(xMain.FlightPlans.Columns.Contains("SendDEPARR"))
                         Assert.Equal("HH:mm", xMain.FlightPlans.Columns("EOBT").DefaultCellStyle.Format)
                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ServerSettingsAreApplied()
+        Dim xMain As frmMain = StartDemo()
+        CallPrivate(xMain, "InitForm_Final", New InitializeReply With {.ServerTime = Date.UtcNow.AddMinutes(-30), .InitStatus = "OK",
+            .InitMessage = "Wartung heute ab 22 Uhr", .DispUTC = True, .DispECET = True, .ANSP_Zugang = "", .ICAO = "ZZZZ",
+            .Name = "Segelfluggelände Musterberg", .Latitude = 50.0, .Longitude = 9.0, .Password = "", .WindowPos = "100/200/600/800",
+            .FPLColumns = {New FPLColumn With {.ColumnName = "Callsign", .ColumnTitle = "Rufzeichen", .ColumnToolTip = "", .ColumnWidth = 90, .ColumnType = "TEXT"}}})
+        Assert.Contains("Bitte beachten Sie folgende Informationen:" & vbNewLine & vbNewLine & "Wartung heute ab 22 Uhr", MessageList())
+        Assert.Contains(MessageList(), Function(m) m.StartsWith("Ihre Systemuhrzeit weicht mehr als 10 Minuten von der Serverzeit ab."))
+        OnUI(xMain, Sub()
+                        Assert.Equal(New Rectangle(200, 100, 800, 600), xMain.Bounds)
+                        Assert.Equal("Segelfluggelände Musterberg", xMain.lblAirport.Text)
+                        Assert.StartsWith("BCMT ", xMain.lblSR_SS.Text)
+                        Assert.True(xMain.AnzeigeInUTCToolStripMenuItem.Checked)
+                        Assert.False(xMain.VFRFlugpläneToolStripMenuItem.Enabled)
+                        Assert.Equal({"SortCol", "FPLInfo", "Callsign"}, xMain.FlightPlans.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name).ToArray)
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub InfoShowsProgramInformation()
+        Dim xMain As frmMain = StartDemo()
+        OnUI(xMain, Sub() xMain.InfoToolStripMenuItem1.PerformClick())
+        WaitFor(Function() Find(Of frmSplash)() IsNot Nothing AndAlso Find(Of frmSplash)().pnlInfo.Visible)
+        Dim xSplash As frmSplash = Find(Of frmSplash)()
+        Assert.Equal("Programm-Information", OnUI(xSplash, Function() xSplash.lblInfo.Text))
+        Assert.Contains("Lizenziert für: DEMO", OnUI(xSplash, Function() xSplash.lblInfoVersion.Text))
+        OnUI(xSplash, Sub() xSplash.cmdInfo.PerformClick())
+        WaitFor(Function() Find(Of frmSplash)() Is Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramErrorIsReportedAndEndsProgram()
+        Dim xMain As frmMain = StartDemo()
+        xMain.BeginInvoke(Sub() xMain.DocumentError(New InvalidOperationException("Testfehler im Raster")))
+        WaitFor(AddressOf Ended)
+        Assert.Contains("Ein Programmfehler ist aufgetreten. Bitte starten Sie den Flugplan-Manager neu!", MessageList())
+        Assert.Contains(StubLog(), Function(l) l.StartsWith("ErrorProtocol ") AndAlso l.EndsWith(": Testfehler im Raster"))
+    End Sub
+
+    <Fact>
+    Public Sub BeendenEndsProgram()
+        Dim xMain As frmMain = StartDemo()
+        OnUI(xMain, Sub() xMain.BeendenToolStripMenuItem1.PerformClick())
+        WaitFor(AddressOf Ended)
+        Assert.Empty(MessageList())
     End Sub
 End Class
