@@ -2,7 +2,6 @@
 ' 127.0.0.1:25 with STARTTLS and AUTH PLAIN (the user and password that the FPLM stand-in hands
 ' out in ANSP_Zugang). Each accepted telegram is stored as it was received, as a file in Outbox.
 Imports System.IO
-Imports System.Net
 Imports System.Net.Security
 Imports System.Net.Sockets
 Imports System.Security.Authentication
@@ -10,7 +9,6 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.Text
 
 Public Class AFTNGateway
-    Private ReadOnly xListener As TcpListener
     Private ReadOnly xCertificate As X509Certificate2
     Private nMessages As Integer
     Public ReadOnly Outbox As String
@@ -19,22 +17,8 @@ Public Class AFTNGateway
         xCertificate = xCert
         Outbox = cOutbox
         Directory.CreateDirectory(Outbox)
-        xListener = New TcpListener(IPAddress.Loopback, nPort)
-        xListener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-        xListener.Start()
+        Listen(nPort, AddressOf HandleSession)
         Console.WriteLine("AFTN: Telegramme werden abgelegt in " & Outbox)
-        Dim xThread As New Threading.Thread(AddressOf AcceptLoop)
-        xThread.IsBackground = True
-        xThread.Start()
-    End Sub
-
-    Private Sub AcceptLoop()
-        Do
-            Dim xClient As TcpClient = xListener.AcceptTcpClient()
-            Dim xThread As New Threading.Thread(Sub() HandleSession(xClient))
-            xThread.IsBackground = True
-            xThread.Start()
-        Loop
     End Sub
 
     Private Sub HandleSession(ByVal xClient As TcpClient)

@@ -34,12 +34,7 @@ Public Class FPLMServer
     Public Sub New(ByVal nPort As Integer, ByVal cFlightFile As String, ByVal xCert As X509Certificate2)
         xCertificate = xCert
         LoadFlights(cFlightFile)
-        xListener = New TcpListener(IPAddress.Loopback, nPort)
-        xListener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
-        xListener.Start()
-        Dim xThread As New Threading.Thread(AddressOf AcceptLoop)
-        xThread.IsBackground = True
-        xThread.Start()
+        xListener = Listen(nPort, AddressOf HandleConnection)
     End Sub
 
     Public ReadOnly Property Port() As Integer
@@ -93,15 +88,6 @@ Public Class FPLMServer
         dLastChange = If(dNow > dLastChange, dNow, dLastChange.AddSeconds(1))
         Return dLastChange
     End Function
-
-    Private Sub AcceptLoop()
-        Do
-            Dim xClient As TcpClient = xListener.AcceptTcpClient()
-            Dim xThread As New Threading.Thread(Sub() HandleConnection(xClient))
-            xThread.IsBackground = True
-            xThread.Start()
-        Loop
-    End Sub
 
     Private Sub HandleConnection(ByVal xClient As TcpClient)
         Try
