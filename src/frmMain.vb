@@ -96,10 +96,6 @@ Partial Friend Class frmMain
     Friend WithEvents ALTNMenuItem As ToolStripMenuItem
     Friend WithEvents NoALTNMenuItem As ToolStripMenuItem
 
-    ''' <summary>
-    ''' Acts only when the item ends up checked; unchecking it leaves the filter and the grid as
-    ''' they are.
-    ''' </summary>
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FlightLOCK = New Object : TimerLOCK = New Object : AftnLOCK = New Object
         xFlightList = New Dictionary(Of String, FPLM.QueryResultFM_Flight)
@@ -142,6 +138,10 @@ Partial Friend Class frmMain
         AddHandler Application.Idle, Sub() If Threading.Thread.CurrentThread Is xUIThread Then Application.ExitThread()
     End Sub
 
+    ''' <summary>
+    ''' Acts only when the item ends up checked; unchecking it leaves the filter and the grid as
+    ''' they are.
+    ''' </summary>
     Private Sub NoALTNMenuItem_Click(sender As Object, e As EventArgs) Handles NoALTNMenuItem.Click
         ' Choosing this item unchecks the other one; bALTNFilter is False only through this item.
         If NoALTNMenuItem.CheckState = CheckState.Checked Then
