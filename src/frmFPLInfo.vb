@@ -805,7 +805,7 @@ Friend Class frmFPLInfo
     Private Sub OpenHelp(ByVal cLabelName As String)
         ' The sender's control name becomes the page anchor, so renaming a label changes which
         ' help section opens.
-        Process.Start(New ProcessStartInfo("http://www.help.example/fm/help/fplfields_DE.htm#" & cLabelName))
+        OpenAddress(New ProcessStartInfo("http://www.help.example/fm/help/fplfields_DE.htm#" & cLabelName))
     End Sub
 
     Private Sub lblAircraft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lblAircraft.Click

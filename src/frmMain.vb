@@ -552,7 +552,7 @@ Partial Friend Class frmMain
     Private Sub HilfeToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles HilfeToolStripMenuItem1.Click
         ' Opens the online help with the system's default handler for the address.
         Dim startInfo As New System.Diagnostics.ProcessStartInfo("https://www.vendor.example/flugplan-manager/online-doku/")
-        System.Diagnostics.Process.Start(startInfo)
+        OpenAddress(startInfo)
     End Sub
 
     Private Sub DemoModusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DemoModusToolStripMenuItem.Click

@@ -143,7 +143,7 @@ Partial Friend Class frmSplash
 
     Private Sub lblDemoLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblDemoLink.LinkClicked
 
-        System.Diagnostics.Process.Start(New ProcessStartInfo("http://www.fplm-product.example"))
+        OpenAddress(New ProcessStartInfo("http://www.fplm-product.example"))
 
     End Sub
 
@@ -155,7 +155,7 @@ Partial Friend Class frmSplash
 
     Private Sub lblInfoLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblInfoLink.LinkClicked
 
-        System.Diagnostics.Process.Start(New ProcessStartInfo("https://www.skyline-systems.example/flugplan-manager/"))
+        OpenAddress(New ProcessStartInfo("https://www.skyline-systems.example/flugplan-manager/"))
 
     End Sub
 

@@ -7,4 +7,16 @@ Module modExtensions
 
         Return cString.Contains(cContain)
     End Function
+
+    ''' <summary>
+    ''' Opens an address with the system's handler. Where the runtime's shell execute fails to
+    ''' start it (Mono on Linux throws although xdg-open is there), xdg-open gets the address.
+    ''' </summary>
+    Public Sub OpenAddress(ByVal startInfo As ProcessStartInfo)
+        Try
+            Process.Start(startInfo)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", startInfo.FileName)
+        End Try
+    End Sub
 End Module

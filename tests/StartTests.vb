@@ -1,4 +1,6 @@
 Imports System.Drawing
+Imports System.IO
+Imports System.Reflection
 Imports FPLM_Client.FPLM
 
 Public Class StartTests
@@ -66,6 +68,24 @@ Public Class StartTests
         Assert.Contains("Lizenziert für: DEMO", OnUI(xSplash, Function() xSplash.lblInfoVersion.Text))
         OnUI(xSplash, Sub() xSplash.cmdInfo.PerformClick())
         WaitFor(Function() Find(Of frmSplash)() Is Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub HelpAndFieldLabelsOpenTheirAddress()
+        Dim cRecord As String = Path.GetTempFileName()
+        Dim cBrowser As String = cRecord & ".sh"
+        File.WriteAllText(cBrowser, "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & cRecord & "'" & vbLf)
+        Process.Start("chmod", "+x " & cBrowser).WaitForExit()
+        Environment.SetEnvironmentVariable("BROWSER", cBrowser)
+        Dim xMain As frmMain = StartDemo()
+        OnUI(xMain, Sub() xMain.HilfeToolStripMenuItem1.PerformClick())
+        Dim xInfo As frmFPLInfo = BoardTests.OpenDetails(xMain, "1001", "FPLInfo")
+        OnUI(xInfo, Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(xInfo.lblEOBT, {EventArgs.Empty}))
+        WaitFor(Function() File.ReadAllLines(cRecord).Length = 2)
+        Assert.Equal({"http://www.help.example/fm/help/fplfields_DE.htm#lblEOBT", "https://www.vendor.example/flugplan-manager/online-doku/"},
+                     File.ReadAllLines(cRecord).OrderBy(Function(l) l, StringComparer.Ordinal).ToArray)
+        Assert.False(Ended())
+        Assert.Empty(MessageList())
     End Sub
 
     <Fact>
