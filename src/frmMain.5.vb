@@ -341,7 +341,8 @@ Partial Class frmMain
         eSecurity.Security.Mode = BasicHttpSecurityMode.Transport
         eAddress = New EndpointAddress("https://fplm.example/interface/fplm_v20.asmx")
         ' The setting FPLM_SERVER points the client at another server.
-        If Environment.GetEnvironmentVariable("FPLM_SERVER") IsNot Nothing Then eAddress = New EndpointAddress(Environment.GetEnvironmentVariable("FPLM_SERVER"))
+        Dim cServer As String = Environment.GetEnvironmentVariable("FPLM_SERVER")
+        If cServer IsNot Nothing Then eAddress = New EndpointAddress(cServer)
 
         Return New FPLM.fplm_v10SoapClient(eSecurity, eAddress)
 
