@@ -282,8 +282,9 @@ Friend Class clsNetCom
     End Function
 
     ''' <summary>
-    ''' Keeps reading until the reply is complete. A single-line reply is complete once "+OK" or
-    ''' "-ERR" appears anywhere. A multi-line reply is complete once it ends with CRLF "." CRLF.
+    ''' Keeps reading until the reply is complete or the connection ends. A single-line reply is
+    ''' complete once "+OK" or "-ERR" appears anywhere. A multi-line reply is complete once it ends
+    ''' with CRLF "." CRLF, or once its "-ERR" line is complete.
     ''' </summary>
     Public Function ReadMessage_POP(Optional ByVal bMultiLine As Boolean = False, Optional ByRef cReturnData As String = "") As Boolean
         Dim nBytes() As Byte
@@ -310,7 +311,10 @@ Friend Class clsNetCom
             Catch ex As Exception
                 nErrorCode = 10011
                 cDetailedErrorMsg = ex.Message
+                Exit Do
             End Try
+            ' Zero bytes: the server has closed the connection.
+            If nRetCount = 0 Then Exit Do
 
             nDecoder = System.Text.Encoding.ASCII.GetDecoder()
             ReDim nChars(nDecoder.GetCharCount(nBytes, 0, nRetCount) - 1)
@@ -322,6 +326,8 @@ Friend Class clsNetCom
                 If xStringBuilder.ToString().Contains("+OK") Or xStringBuilder.ToString().Contains("-ERR") Then Exit Do
             Else
                 If xStringBuilder.ToString().EndsWith(vbNewLine & "." & vbNewLine) Then Exit Do
+                ' A refused multi-line command gets a single "-ERR" line only.
+                If xStringBuilder.ToString().StartsWith("-ERR") AndAlso xStringBuilder.ToString().EndsWith(vbNewLine) Then Exit Do
             End If
         Loop
 

@@ -426,6 +426,8 @@ Friend Class clsSMTPClient
                 nErrorCode = 10101 'UnhandledError
                 cDetailedErrorMsg = ex.Message
                 Proto(ex.Message & vbCrLf & ex.StackTrace)
+                ' Closed here too, so the next Connect does not reuse a session that never logged in.
+                xSSLNetCom.Disconnect()
             End Try
         End If
         Return bReturn
@@ -537,8 +539,9 @@ Friend Class clsSMTPClient
                                                 If lAttachments.Count > 0 Then
                                                     If Not xSSLNetCom.SendData("Content-Type: multipart/mixed;") Then Exit Do
                                                     If Not xSSLNetCom.SendData(vbTab & "boundary=" & Chr(34) & "----_" & cBoundary & Chr(34)) Then Exit Do
-                                                    If Not xSSLNetCom.SendData("This is a multi-part message in MIME format.") Then Exit Do
+                                                    ' The empty line ends the mail's header block; the preamble follows it.
                                                     If Not xSSLNetCom.SendData("") Then Exit Do
+                                                    If Not xSSLNetCom.SendData("This is a multi-part message in MIME format.") Then Exit Do
                                                     If Not xSSLNetCom.SendData("------_" & cBoundary) Then Exit Do
                                                 End If
 
@@ -549,7 +552,8 @@ Friend Class clsSMTPClient
                                                 If Not xSSLNetCom.SendData("Content-Transfer-Encoding: 8bit") Then Exit Do
                                             End If
 
-                                            ' The empty line ends the header block. Everything
+                                            ' The empty line ends the header block (with
+                                            ' attachments, that of the text part). Everything
                                             ' after it is body.
                                             If Not xSSLNetCom.SendData("") Then Exit Do
                                             If Not xSSLNetCom.SendData(cMessage) Then Exit Do
@@ -625,6 +629,9 @@ Friend Class clsSMTPClient
             nErrorCode = 10102 ' Unhandled error
             cDetailedErrorMsg = ex.Message
             Proto(ex.Message & vbCrLf & ex.StackTrace)
+            ' A session left inside DATA (e.g. an unreadable attachment) is closed, so the half
+            ' mail is dropped and the next Connect starts afresh.
+            If xSSLNetCom IsNot Nothing Then xSSLNetCom.Disconnect()
         End Try
         Return bReturn
     End Function

@@ -51,7 +51,9 @@ Public Class AFTNGateway
                         Dim xMessage As New StringBuilder
                         Do
                             Dim cData As String = ReadLine(xStream)
-                            If cData Is Nothing OrElse cData = "." Then Exit Do
+                            ' A session that ends before "." leaves no telegram.
+                            If cData Is Nothing Then Return
+                            If cData = "." Then Exit Do
                             If cData.StartsWith(".") Then cData = cData.Substring(1)
                             xMessage.Append(cData & vbCrLf)
                         Loop

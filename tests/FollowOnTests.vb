@@ -98,6 +98,42 @@ Public Class FollowOnTests
         Assert.NotNull(Find(Of frmFPLInfo)())
     End Sub
 
+    ''' <summary>
+    ''' The mail classes under the telegrams, against the gateway stand-in: a refused login or a
+    ''' missing attachment ends the session, a MIME preamble stands in the body, a POP read ends
+    ''' when the server closes.
+    ''' </summary>
+    <Fact>
+    Public Sub MailSessionsEndCleanlyAfterErrors()
+        StartStubs()
+        Dim xSMTP As New clsSMTPClient With {.SMTPHost = "localhost", .SMTPUseAuth = clsNetCom.AuthMethod.AUTH_SSL, .SenderAddress = "edzz@localhost",
+            .RcpAddress = "aftn@localhost", .SMTPUser = FPLMServer.AFTN_USER, .SMTPPassword = FPLMServer.AFTN_PASSWORD, .Subject = "Test"}
+        ' CRAM-MD5, the default, is not offered: a second try is refused as well, not let in.
+        Assert.False(xSMTP.Connect())
+        Assert.False(xSMTP.Connect())
+        Assert.Equal(10101, xSMTP.ErrorCode)
+        xSMTP.SMTPAuthSequence = "PLAIN"
+        Assert.True(xSMTP.Connect())
+        xSMTP.Message = "Anhang fehlt"
+        xSMTP.AddAttachement = Path.Combine(Outbox, "fehlt.bin")
+        Assert.False(xSMTP.SendMail())
+        xSMTP.ClearAttachments()
+        File.WriteAllText(Path.Combine(Outbox, "plan.bin"), "EDZZ")
+        xSMTP.AddAttachement = Path.Combine(Outbox, "plan.bin")
+        Assert.True(xSMTP.Connect())
+        Assert.True(xSMTP.SendMail(), CStr(xSMTP.ErrorCode))
+        xSMTP.Disconnect()
+        Dim cMail As String = Telegram(Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("EDZZ")))
+        Assert.DoesNotContain("This is a multi-part message", cMail.Substring(0, cMail.IndexOf(vbCrLf & vbCrLf)))
+
+        Dim xPOP As New clsNetCom
+        Assert.True(xPOP.Connect("localhost", 25, clsNetCom.AuthMethod.AUTH_None))
+        xPOP.SendData("QUIT")
+        Dim xRead As Tasks.Task(Of Boolean) = Tasks.Task.Run(Function() xPOP.ReadMessage_POP())
+        Assert.True(xRead.Wait(10000))
+        Assert.False(xRead.Result)
+    End Sub
+
     Private Shared Function OpenVFR(ByVal xMain As frmMain, ByVal xItem As ToolStripMenuItem) As frmVFRPlan
         OnUI(xMain, Sub() xItem.PerformClick())
         WaitFor(Function() Find(Of frmVFRPlan)() IsNot Nothing AndAlso Find(Of frmVFRPlan)().Visible)
