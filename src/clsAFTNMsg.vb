@@ -644,9 +644,11 @@ Class clsAFTNMsg
         If cInput.Length > (nLineLength - 2) Then
             For I = 1 To cInput.Length
                 nLen = nLen + 1
-                ' A CR LF already in the input restarts the count.
+                ' A CR LF already in the input restarts the count and drops the earlier line's
+                ' break position.
                 If Mid(cInput, I, 2) = Chr(13) & Chr(10) Then
                     nLen = 0
+                    nBreakpos = 0
                 End If
                 If Mid(cInput, I, 1) = "-" Or Mid(cInput, I, 1) = " " Then
                     nBreakpos = I

@@ -229,6 +229,8 @@ Friend Class clsSMTPClient
                 Else
                     If InStr(Value, vbCr) <> 0 Then
                         cLF = vbCr
+                    ElseIf InStr(Value, vbLf) <> 0 Then
+                        cLF = vbLf
                     Else    ' I expect that no Linefeed is present
                         cLF = Nothing
                     End If
@@ -236,8 +238,8 @@ Friend Class clsSMTPClient
 
                 ' Message in Zeilen zerlegen und danach wieder zusammensetzen
                 cTemp = Value
-                ' With cLF = Nothing, Split returns the whole text as one element, so an empty
-                ' or LF-only text is handled as a single line.
+                ' With cLF = Nothing, Split returns the whole text as one element, so a text
+                ' without line breaks is handled as a single line.
                 aTempList = Split(cTemp, cLF)
                 For nLineCount = 0 To UBound(aTempList)
                     ' A line holding only "." ends the DATA phase, so every line starting with
@@ -502,10 +504,9 @@ Friend Class clsSMTPClient
                                             ' Send Subject, Date, Mailer, Priority and Note
                                             If (nSendMode = SendMode.MODE_DFS) Then
                                                 If Not xSSLNetCom.SendData("Subject: AFTN-TXT") Then Exit Do
-                                                ' In DFS mode the date is UTC with a literal "GMT".
-                                                ' The day name comes from GetUSDay, which uses local
-                                                ' time.
-                                                If Not xSSLNetCom.SendData("Date: " & GetUSDay() & ", " & System.TimeZoneInfo.ConvertTimeToUtc(Now).ToString("dd MMM yyyy HH:mm:ss \G\M\T", System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))) Then Exit Do
+                                                ' In DFS mode the date, day name included, is UTC
+                                                ' with a literal "GMT".
+                                                If Not xSSLNetCom.SendData("Date: " & System.TimeZoneInfo.ConvertTimeToUtc(Now).ToString("ddd, dd MMM yyyy HH:mm:ss \G\M\T", System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))) Then Exit Do
                                                 If Not xSSLNetCom.SendData("X-Mailer: Sampleworks AFTN Gateway") Then Exit Do
                                                 If Not xSSLNetCom.SendData("X-Priority: 3") Then Exit Do
                                                 If Not xSSLNetCom.SendData("X-Note: AFTN-TXT") Then Exit Do
@@ -907,7 +908,7 @@ Friend Class clsSMTPClient
         Do While sIn.Length > 0  ' vorhandenen Buffer abarbeiten
             ' Codeheader schicken
             cResult = cResult & B_CODE_HDR
-            cResult = cResult & Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(sIn.Substring(0, Math.Min(nMaxLen, sIn.Length))))
+            cResult = cResult & Convert.ToBase64String(System.Text.Encoding.GetEncoding(CHAR_SET).GetBytes(sIn.Substring(0, Math.Min(nMaxLen, sIn.Length))))
             cResult = cResult & CODE_END
             ' Each further encoded word is folded onto a new header line starting with a tab,
             ' so the header stays one logical line.

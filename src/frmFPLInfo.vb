@@ -591,7 +591,9 @@ Friend Class frmFPLInfo
                         grpOtherFollowOn.Enabled = True
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Fehler beim Senden der Meldung!" & vbCrLf & vbCrLf & ex.Message)
+                    grpDEPARR.Enabled = True
+                    grpOtherFollowOn.Enabled = True
                 Finally
                     xParent.ReleaseLockAFTN()
                 End Try
@@ -681,7 +683,9 @@ Friend Class frmFPLInfo
 
 
                 Catch ex As Exception
-
+                    MsgBox("Fehler beim Senden der Meldung!" & vbCrLf & vbCrLf & ex.Message)
+                    grpDEPARR.Enabled = True
+                    grpOtherFollowOn.Enabled = True
                 Finally
                     xParent.ReleaseLockAFTN()
                 End Try
@@ -791,7 +795,11 @@ Friend Class frmFPLInfo
                     End If
                 End If
             Catch ex As Exception
-
+                MsgBox("Fehler beim Senden der Meldung!" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Flugplan-Manager")
+                grpDEPARR.Enabled = True
+                If bIsEnabled Then
+                    grpOtherFollowOn.Enabled = True
+                End If
             Finally
                 xParent.ReleaseLockAFTN()
             End Try

@@ -322,6 +322,7 @@ Partial Friend Class frmMain
                         If xRule.BPOL AndAlso xRule.Customs Then xFlight.Cells("Customs").Value = "BPol + Zoll"
                         If xRule.BPOL AndAlso Not xRule.Customs Then xFlight.Cells("Customs").Value = "BPol"
                         If Not xRule.BPOL AndAlso xRule.Customs Then xFlight.Cells("Customs").Value = "Zoll"
+                        If Not xRule.BPOL AndAlso Not xRule.Customs Then xFlight.Cells("Customs").Value = ""
                     End If
                     If FlightPlans.Columns.Contains("EOBT") Then
                         ' A changed time makes the window flash.

@@ -200,7 +200,8 @@ Public Class frmVFRPlan
                 End If
                 Me.Close()
             Catch ex As Exception
-
+                MsgBox("Fehler beim Senden der Meldung!" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Flugplan-Manager")
+                cmdSend.Enabled = True
             Finally
                 xParent.ReleaseLockAFTN()
             End Try
