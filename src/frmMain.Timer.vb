@@ -83,7 +83,6 @@ Partial Friend Class frmMain
 					End If
 				End If
 
-				'Patch {U002}
 				Try
 					' OpenForms can change while it is being enumerated. Both Try blocks keep a
 					' failing info form from ending the tick.
@@ -229,7 +228,6 @@ Partial Friend Class frmMain
 									' unlisted status leaves mStatus empty and clears the cell.
 									If xFlight.Status = "ARR" Then
 										'Flug abgeschlossen
-										'Patch {U003}
 										If xFlight.DiversionAerodrome.Length > 0 AndAlso xFlight.DiversionAerodrome <> cLocalICAO Then
 											mStatus = "Abgeschlossen, Ausweichlandung: " & xFlight.DiversionAerodrome
 										Else
@@ -240,7 +238,6 @@ Partial Friend Class frmMain
 										mStatus = "Gestrichen"
 									ElseIf xFlight.Status = "DEP" Then
 										'Flug aktiv
-										'Patch {U001}: Divert for Aerodrome
 										If xFlight.DiversionAerodrome.Length > 0 AndAlso xFlight.DiversionAerodrome <> cLocalICAO Then
 											mStatus = "Aktiv, Ausweichlandung: " & xFlight.DiversionAerodrome
 										ElseIf xFlight.FollowOnMsg = "ARR" Then
