@@ -290,7 +290,7 @@ Friend Class clsNetCom
         Dim nBytes() As Byte
         Dim nChars() As Char
         Dim xStringBuilder As StringBuilder
-        Dim nDecoder As Decoder
+        Dim xDecoder As Decoder
         Dim nRetCount As Integer
 
         ReDim nBytes(2047)
@@ -316,9 +316,9 @@ Friend Class clsNetCom
             ' Zero bytes: the server has closed the connection.
             If nRetCount = 0 Then Exit Do
 
-            nDecoder = System.Text.Encoding.ASCII.GetDecoder()
-            ReDim nChars(nDecoder.GetCharCount(nBytes, 0, nRetCount) - 1)
-            nDecoder.GetChars(nBytes, 0, nRetCount, nChars, 0)
+            xDecoder = System.Text.Encoding.ASCII.GetDecoder()
+            ReDim nChars(xDecoder.GetCharCount(nBytes, 0, nRetCount) - 1)
+            xDecoder.GetChars(nBytes, 0, nRetCount, nChars, 0)
 
             xStringBuilder.Append(nChars)
 
@@ -360,7 +360,7 @@ Friend Class clsNetCom
         Dim nBytes() As Byte
         Dim nChars() As Char
         Dim xStringBuilder As StringBuilder
-        Dim nDecoder As Decoder
+        Dim xDecoder As Decoder
         Dim nRetCount As Integer
 
         ReDim nBytes(2047)
@@ -382,9 +382,9 @@ Friend Class clsNetCom
             cDetailedErrorMsg = ex.Message
         End Try
 
-        nDecoder = System.Text.Encoding.ASCII.GetDecoder()
-        ReDim nChars(nDecoder.GetCharCount(nBytes, 0, nRetCount) - 1)
-        nDecoder.GetChars(nBytes, 0, nRetCount, nChars, 0)
+        xDecoder = System.Text.Encoding.ASCII.GetDecoder()
+        ReDim nChars(xDecoder.GetCharCount(nBytes, 0, nRetCount) - 1)
+        xDecoder.GetChars(nBytes, 0, nRetCount, nChars, 0)
 
         xStringBuilder.Append(nChars)
 ende:

@@ -746,11 +746,11 @@ Friend Class clsSMTPClient
         Dim aOutbuffer As Byte()
         Dim n As Integer
         Dim cOutput As String
-        Dim cHexShit As String
+        Dim cHexByte As String
 
         ' Initialize vars
         cOutput = ""
-        cHexShit = ""
+        cHexByte = ""
 
         ' Als Byte-Array speichern
         aByte = System.Text.Encoding.Default().GetBytes(cData)
@@ -760,9 +760,9 @@ Friend Class clsSMTPClient
 
         ' Byte-Array in String konvertieren (nur Zeichen Hex)
         For n = 0 To aOutbuffer.Length - 1
-            cHexShit = Hex(aOutbuffer(n))
-            If cHexShit.Length = 1 Then cHexShit = "0" & cHexShit
-            cOutput = cOutput & cHexShit
+            cHexByte = Hex(aOutbuffer(n))
+            If cHexByte.Length = 1 Then cHexByte = "0" & cHexByte
+            cOutput = cOutput & cHexByte
         Next
 
         Return cOutput

@@ -262,111 +262,111 @@ Partial Friend Class frmMain
                 dLastUpdate = xFlightReply.NewLastUpdate
 
                 'Inserts/updates a row
-                For Each xRule As QueryResultFM_Flight In xFlightReply.Flights
-                    Dim xFlight As System.Windows.Forms.DataGridViewRow
+                For Each xFlight As QueryResultFM_Flight In xFlightReply.Flights
+                    Dim xRow As System.Windows.Forms.DataGridViewRow
 
                     'Marks the grid row information that can be used to identify the correct row
                     SyncLock FlightLOCK
                         ' Remove before Add, because adding an existing key to the dictionary
                         ' throws.
-                        If xFlightList.ContainsKey(xRule.Eintrag) Then xFlightList.Remove(xRule.Eintrag)
-                        If bShowAllFPL OrElse Not "CNL/ARR".RealContains(xRule.Status) Then
-                            xFlightList.Add(xRule.Eintrag, xRule)
+                        If xFlightList.ContainsKey(xFlight.Eintrag) Then xFlightList.Remove(xFlight.Eintrag)
+                        If bShowAllFPL OrElse Not "CNL/ARR".RealContains(xFlight.Status) Then
+                            xFlightList.Add(xFlight.Eintrag, xFlight)
                         End If
 
                         'Searches for existing row
-                        xFlight = FindRow(xRule.Eintrag)
-                        If xFlight Is Nothing Then
+                        xRow = FindRow(xFlight.Eintrag)
+                        If xRow Is Nothing Then
 
                             'In case there is no row, but a matching airport or 24-hours filter reduces the number of rows, then no action needed
-                            If bShowAllFPL OrElse Not "CNL/ARR".RealContains(xRule.Status) Then
+                            If bShowAllFPL OrElse Not "CNL/ARR".RealContains(xFlight.Status) Then
                                 ' Filters are checked only when a new row is added. Rows already
                                 ' shown keep being updated even if they no longer match. Country
                                 ' filter: 0 shows all flights, 1 those with an end outside
                                 ' Deutschland, 2 customs flights, 3 BPOL flights.
-                                If bALTNFilter OrElse (Not bALTNFilter AndAlso (xRule.Departure = cLocalICAO OrElse xRule.Destination = cLocalICAO)) Then
-                                    If nCountryFilter = 0 OrElse (nCountryFilter = 1 AndAlso (xRule.Departure_Country <> "Deutschland" OrElse xRule.Destination_Country <> "Deutschland")) OrElse (nCountryFilter = 2 AndAlso xRule.Customs = True) OrElse (nCountryFilter = 3 AndAlso xRule.BPOL = True) Then
+                                If bALTNFilter OrElse (Not bALTNFilter AndAlso (xFlight.Departure = cLocalICAO OrElse xFlight.Destination = cLocalICAO)) Then
+                                    If nCountryFilter = 0 OrElse (nCountryFilter = 1 AndAlso (xFlight.Departure_Country <> "Deutschland" OrElse xFlight.Destination_Country <> "Deutschland")) OrElse (nCountryFilter = 2 AndAlso xFlight.Customs = True) OrElse (nCountryFilter = 3 AndAlso xFlight.BPOL = True) Then
 
                                         'In all other cases a new row is added
-                                        xFlight = FlightPlans.Rows(FlightPlans.Rows.Add())
+                                        xRow = FlightPlans.Rows(FlightPlans.Rows.Add())
                                         ' The row Tag holds Eintrag, which FindRow matches on.
-                                        xFlight.Tag = xRule.Eintrag : xFlight.Cells("FPLInfo").ToolTipText = "Flugdetails anzeigen"
+                                        xRow.Tag = xFlight.Eintrag : xRow.Cells("FPLInfo").ToolTipText = "Flugdetails anzeigen"
                                         bFlashWindow = True
                                     End If
                                 End If
                             End If
                         End If
                         ' Flights without a row get no cell updates.
-                        If xFlight Is Nothing Then Continue For
+                        If xRow Is Nothing Then Continue For
 
                         'CNL/ARR flights that must be closed are deleted from the flight plan grid
-                        If Not bShowAllFPL AndAlso "CNL/ARR".RealContains(xRule.Status) Then
-                            If xRule.Status = "CNL" Then bFlashWindow = True
+                        If Not bShowAllFPL AndAlso "CNL/ARR".RealContains(xFlight.Status) Then
+                            If xFlight.Status = "CNL" Then bFlashWindow = True
                             ' Any open detail window for a removed flight is closed as well.
-                            FlightPlans.Rows.Remove(xFlight) : Dim xOpenInfo = FindFlightForm(xRule.Eintrag) : If xOpenInfo IsNot Nothing Then xOpenInfo.Close()
+                            FlightPlans.Rows.Remove(xRow) : Dim xOpenInfo = FindFlightForm(xFlight.Eintrag) : If xOpenInfo IsNot Nothing Then xOpenInfo.Close()
                             Continue For
                         End If
                     End SyncLock
 
                     'Updates the flight plan data
-                    If FlightPlans.Columns.Contains("Callsign") Then xFlight.Cells("Callsign").Value = xRule.Callsign
-                    If FlightPlans.Columns.Contains("FlightNumber") Then xFlight.Cells("FlightNumber").Value = xRule.FlightNumber
-                    If FlightPlans.Columns.Contains("Registration") Then xFlight.Cells("Registration").Value = xRule.Registration
-                    If FlightPlans.Columns.Contains("Rules") Then xFlight.Cells("Rules").Value = xRule.FlightRules
+                    If FlightPlans.Columns.Contains("Callsign") Then xRow.Cells("Callsign").Value = xFlight.Callsign
+                    If FlightPlans.Columns.Contains("FlightNumber") Then xRow.Cells("FlightNumber").Value = xFlight.FlightNumber
+                    If FlightPlans.Columns.Contains("Registration") Then xRow.Cells("Registration").Value = xFlight.Registration
+                    If FlightPlans.Columns.Contains("Rules") Then xRow.Cells("Rules").Value = xFlight.FlightRules
                     ' In a single-line If, every statement after Then is conditional, so the
                     ' tooltip is set only when the column exists.
-                    If FlightPlans.Columns.Contains("Type") Then xFlight.Cells("Type").Value = xRule.AircraftType & " / " & xRule.WTC : xFlight.Cells("Type").ToolTipText = xRule.AircraftType_Name
-                    If FlightPlans.Columns.Contains("ADEP") Then xFlight.Cells("ADEP").Value = xRule.Departure : xFlight.Cells("ADEP").ToolTipText = xRule.Departure_Name
-                    If FlightPlans.Columns.Contains("ADES") Then xFlight.Cells("ADES").Value = xRule.Destination : xFlight.Cells("ADES").ToolTipText = xRule.Destination_Name
+                    If FlightPlans.Columns.Contains("Type") Then xRow.Cells("Type").Value = xFlight.AircraftType & " / " & xFlight.WTC : xRow.Cells("Type").ToolTipText = xFlight.AircraftType_Name
+                    If FlightPlans.Columns.Contains("ADEP") Then xRow.Cells("ADEP").Value = xFlight.Departure : xRow.Cells("ADEP").ToolTipText = xFlight.Departure_Name
+                    If FlightPlans.Columns.Contains("ADES") Then xRow.Cells("ADES").Value = xFlight.Destination : xRow.Cells("ADES").ToolTipText = xFlight.Destination_Name
                     If FlightPlans.Columns.Contains("Customs") Then
-                        If xRule.BPOL AndAlso xRule.Customs Then xFlight.Cells("Customs").Value = "BPol + Zoll"
-                        If xRule.BPOL AndAlso Not xRule.Customs Then xFlight.Cells("Customs").Value = "BPol"
-                        If Not xRule.BPOL AndAlso xRule.Customs Then xFlight.Cells("Customs").Value = "Zoll"
-                        If Not xRule.BPOL AndAlso Not xRule.Customs Then xFlight.Cells("Customs").Value = ""
+                        If xFlight.BPOL AndAlso xFlight.Customs Then xRow.Cells("Customs").Value = "BPol + Zoll"
+                        If xFlight.BPOL AndAlso Not xFlight.Customs Then xRow.Cells("Customs").Value = "BPol"
+                        If Not xFlight.BPOL AndAlso xFlight.Customs Then xRow.Cells("Customs").Value = "Zoll"
+                        If Not xFlight.BPOL AndAlso Not xFlight.Customs Then xRow.Cells("Customs").Value = ""
                     End If
                     If FlightPlans.Columns.Contains("EOBT") Then
                         ' A changed time makes the window flash.
-                        If Not xFlight.Cells("EOBT").Value = ConvertTime(xRule.EOBT) Then bFlashWindow = True
-                        xFlight.Cells("EOBT").Value = ConvertTime(xRule.EOBT)
+                        If Not xRow.Cells("EOBT").Value = ConvertTime(xFlight.EOBT) Then bFlashWindow = True
+                        xRow.Cells("EOBT").Value = ConvertTime(xFlight.EOBT)
                     End If
                     ' A zero ATOT is not written, so a value already shown stays.
-                    If FlightPlans.Columns.Contains("ATOT") AndAlso xRule.ATOT <> TimeSerial(0, 0, 0) Then
-                        If Not xFlight.Cells("ATOT").Value = ConvertTime(xRule.ATOT) Then bFlashWindow = True
-                        xFlight.Cells("ATOT").Value = ConvertTime(xRule.ATOT)
+                    If FlightPlans.Columns.Contains("ATOT") AndAlso xFlight.ATOT <> TimeSerial(0, 0, 0) Then
+                        If Not xRow.Cells("ATOT").Value = ConvertTime(xFlight.ATOT) Then bFlashWindow = True
+                        xRow.Cells("ATOT").Value = ConvertTime(xFlight.ATOT)
                     End If
                     If FlightPlans.Columns.Contains("CTOT") Then
                         ' A zero CTOT clears the cell. A CTOT that disappears also makes the
                         ' window flash.
-                        If xRule.CTOT = TimeSerial(0, 0, 0) Then
-                            If IsDate(xFlight.Cells("CTOT").Value) Then bFlashWindow = True
-                            xFlight.Cells("CTOT").Value = ""
+                        If xFlight.CTOT = TimeSerial(0, 0, 0) Then
+                            If IsDate(xRow.Cells("CTOT").Value) Then bFlashWindow = True
+                            xRow.Cells("CTOT").Value = ""
                         Else
-                            If Not IsDate(xFlight.Cells("CTOT").Value) OrElse Not xFlight.Cells("CTOT").Value = ConvertTime(xRule.CTOT) Then bFlashWindow = True
-                            xFlight.Cells("CTOT").Value = ConvertTime(xRule.CTOT)
+                            If Not IsDate(xRow.Cells("CTOT").Value) OrElse Not xRow.Cells("CTOT").Value = ConvertTime(xFlight.CTOT) Then bFlashWindow = True
+                            xRow.Cells("CTOT").Value = ConvertTime(xFlight.CTOT)
                         End If
                     End If
                     ' Sorting text in the form yyyy-MM-dd HH:mm gives chronological order because
                     ' every field is zero-padded.
-                    xFlight.Cells("SortCol").Value = CalculateTimeAtAirport(xRule).ToString("yyyy-MM-dd HH:mm")
+                    xRow.Cells("SortCol").Value = CalculateTimeAtAirport(xFlight).ToString("yyyy-MM-dd HH:mm")
 
                     'Formats arrival and departure background of flights based on ATA / ATD
-                    If xRule.Status = "CNL" OrElse xRule.Status = "ARR" OrElse xRule.FollowOnMsg = "DEP" OrElse xRule.FollowOnMsg = "ARR" OrElse xRule.FollowOnMsg = "DIVARR" OrElse (xRule.Departure = cLocalICAO AndAlso xRule.Destination <> cLocalICAO AndAlso xRule.ATOT <> TimeSerial(0, 0, 0)) Then
-                        xFlight.DefaultCellStyle.BackColor = Color.LightGray
-                        If FlightPlans.Columns.Contains("EOBT") Then xFlight.Cells("EOBT").Style.BackColor = Color.Empty : xFlight.Cells("EOBT").Style.SelectionBackColor = Color.Empty : xFlight.Cells("EOBT").Style.ForeColor = Color.Empty : xFlight.Cells("EOBT").Style.SelectionForeColor = Color.Empty
-                        If FlightPlans.Columns.Contains("ETA") Then xFlight.Cells("ETA").Style.BackColor = Color.Empty : xFlight.Cells("ETA").Style.SelectionBackColor = Color.Empty : xFlight.Cells("ETA").Style.ForeColor = Color.Empty : xFlight.Cells("ETA").Style.SelectionForeColor = Color.Empty
+                    If xFlight.Status = "CNL" OrElse xFlight.Status = "ARR" OrElse xFlight.FollowOnMsg = "DEP" OrElse xFlight.FollowOnMsg = "ARR" OrElse xFlight.FollowOnMsg = "DIVARR" OrElse (xFlight.Departure = cLocalICAO AndAlso xFlight.Destination <> cLocalICAO AndAlso xFlight.ATOT <> TimeSerial(0, 0, 0)) Then
+                        xRow.DefaultCellStyle.BackColor = Color.LightGray
+                        If FlightPlans.Columns.Contains("EOBT") Then xRow.Cells("EOBT").Style.BackColor = Color.Empty : xRow.Cells("EOBT").Style.SelectionBackColor = Color.Empty : xRow.Cells("EOBT").Style.ForeColor = Color.Empty : xRow.Cells("EOBT").Style.SelectionForeColor = Color.Empty
+                        If FlightPlans.Columns.Contains("ETA") Then xRow.Cells("ETA").Style.BackColor = Color.Empty : xRow.Cells("ETA").Style.SelectionBackColor = Color.Empty : xRow.Cells("ETA").Style.ForeColor = Color.Empty : xRow.Cells("ETA").Style.SelectionForeColor = Color.Empty
                     Else
                         ' Selection colours are set too, so the green stays visible on a selected
                         ' row.
-                        If xRule.Departure = cLocalICAO AndAlso FlightPlans.Columns.Contains("EOBT") Then xFlight.Cells("EOBT").Style.BackColor = Color.LightGreen : xFlight.Cells("EOBT").Style.SelectionBackColor = Color.LightGreen : xFlight.Cells("EOBT").Style.ForeColor = Color.Black : xFlight.Cells("EOBT").Style.SelectionForeColor = Color.Black
-                        If xRule.Destination = cLocalICAO AndAlso FlightPlans.Columns.Contains("ETA") Then xFlight.Cells("ETA").Style.BackColor = Color.LightGreen : xFlight.Cells("ETA").Style.SelectionBackColor = Color.LightGreen : xFlight.Cells("ETA").Style.ForeColor = Color.Black : xFlight.Cells("ETA").Style.SelectionForeColor = Color.Black
+                        If xFlight.Departure = cLocalICAO AndAlso FlightPlans.Columns.Contains("EOBT") Then xRow.Cells("EOBT").Style.BackColor = Color.LightGreen : xRow.Cells("EOBT").Style.SelectionBackColor = Color.LightGreen : xRow.Cells("EOBT").Style.ForeColor = Color.Black : xRow.Cells("EOBT").Style.SelectionForeColor = Color.Black
+                        If xFlight.Destination = cLocalICAO AndAlso FlightPlans.Columns.Contains("ETA") Then xRow.Cells("ETA").Style.BackColor = Color.LightGreen : xRow.Cells("ETA").Style.SelectionBackColor = Color.LightGreen : xRow.Cells("ETA").Style.ForeColor = Color.Black : xRow.Cells("ETA").Style.SelectionForeColor = Color.Black
                     End If
 
                     'Notifies open flight information windows to refresh their data
-                    Dim xFLInfo As frmFPLInfo = FindFlightForm(xRule.Eintrag)
+                    Dim xFLInfo As frmFPLInfo = FindFlightForm(xFlight.Eintrag)
                     If xFLInfo IsNot Nothing Then
                         ' An error in a detail window is ignored so the remaining flights are
                         ' still updated.
-                        Try : xFLInfo.Flight = xRule : xFLInfo.DisplayFlightData()
+                        Try : xFLInfo.Flight = xFlight : xFLInfo.DisplayFlightData()
                         Catch ex As Exception
                             'do nothing...
                         End Try
@@ -445,13 +445,13 @@ Partial Friend Class frmMain
     ''' Linear search by Tag. Returns Nothing when no row matches.
     ''' </summary>
     Private Function FindRow(cEintrag As String) As DataGridViewRow
-        Dim xFlight As DataGridViewRow = Nothing
+        Dim xRow As DataGridViewRow = Nothing
         For i As Integer = 0 To FlightPlans.Rows.Count - 1
             If FlightPlans.Rows(i).Tag = cEintrag Then
-                xFlight = FlightPlans.Rows(i) : Exit For
+                xRow = FlightPlans.Rows(i) : Exit For
             End If
         Next
-        Return xFlight
+        Return xRow
     End Function
     ''' <summary>
     ''' Returns the first open detail window for this Eintrag, or Nothing.

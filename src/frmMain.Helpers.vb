@@ -81,30 +81,30 @@ Partial Class frmMain
 
     Private Sub AddFollowOnRow(ByVal dSendDate As Date, ByVal cMsgType As String, ByVal cCallsign As String, ByVal cDeparture As String, ByVal cDeparture_Name As String, ByVal cDestination As String, ByVal cDestination_Name As String, ByVal dFPLTime As Date)
 
-        Dim nRow As DataGridViewRow
+        Dim xRow As DataGridViewRow
 
-        nRow = FollowOnProt.Rows(FollowOnProt.Rows.Add())
+        xRow = FollowOnProt.Rows(FollowOnProt.Rows.Add())
 
-        nRow.Cells.Item("SendTime").Value = ConvertTime(dSendDate)
-        nRow.Cells.Item("Callsign").Value = cCallsign
-        nRow.Cells.Item("Departure").Value = cDeparture
-        nRow.Cells.Item("Departure_Name").Value = cDeparture_Name
-        nRow.Cells.Item("Destination").Value = cDestination
-        nRow.Cells.Item("Destination_Name").Value = cDestination_Name
+        xRow.Cells.Item("SendTime").Value = ConvertTime(dSendDate)
+        xRow.Cells.Item("Callsign").Value = cCallsign
+        xRow.Cells.Item("Departure").Value = cDeparture
+        xRow.Cells.Item("Departure_Name").Value = cDeparture_Name
+        xRow.Cells.Item("Destination").Value = cDestination
+        xRow.Cells.Item("Destination_Name").Value = cDestination_Name
 
         Select Case cMsgType
             Case "DEP"
                 ' The UTC/LCL suffix follows the same bDispUTC switch that ConvertTime uses.
                 ' An unknown message type leaves the MsgType cell empty.
-                nRow.Cells.Item("MsgType").Value = "gestartet um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
+                xRow.Cells.Item("MsgType").Value = "gestartet um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
             Case "ARR"
-                nRow.Cells.Item("MsgType").Value = "gelandet um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
+                xRow.Cells.Item("MsgType").Value = "gelandet um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
             Case "DIVARR"
-                nRow.Cells.Item("MsgType").Value = "Ausweichlandung in " & cLocalICAO & " um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
+                xRow.Cells.Item("MsgType").Value = "Ausweichlandung in " & cLocalICAO & " um " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
             Case "DLA"
-                nRow.Cells.Item("MsgType").Value = "verspätet auf " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
+                xRow.Cells.Item("MsgType").Value = "verspätet auf " & ConvertTime(dFPLTime).ToString("HH:mm") & IIf(bDispUTC, " UTC", " LCL")
             Case "CNL"
-                nRow.Cells.Item("MsgType").Value = "gestrichen"
+                xRow.Cells.Item("MsgType").Value = "gestrichen"
         End Select
 
     End Sub
@@ -324,27 +324,27 @@ Partial Class frmMain
         ' connection in the application, not only this client.
         ServicePointManager.ServerCertificateValidationCallback = AddressOf ZALSANIX_ValidateServerCertificate
 
-        Dim eSecurity As New BasicHttpBinding
-        Dim eAddress As EndpointAddress
+        Dim xBinding As New BasicHttpBinding
+        Dim xAddress As EndpointAddress
 
-        eSecurity.Name = "FPLMSoap"
-        eSecurity.CloseTimeout = New TimeSpan(0, 1, 0)
-        eSecurity.OpenTimeout = New TimeSpan(0, 1, 0)
-        eSecurity.ReceiveTimeout = New TimeSpan(0, 1, 0)
-        eSecurity.SendTimeout = New TimeSpan(0, 1, 0)
-        eSecurity.HostNameComparisonMode = ServiceModel.HostNameComparisonMode.StrongWildcard
-        eSecurity.MaxBufferPoolSize = 1572864
-        eSecurity.MaxReceivedMessageSize = 6000000
+        xBinding.Name = "FPLMSoap"
+        xBinding.CloseTimeout = New TimeSpan(0, 1, 0)
+        xBinding.OpenTimeout = New TimeSpan(0, 1, 0)
+        xBinding.ReceiveTimeout = New TimeSpan(0, 1, 0)
+        xBinding.SendTimeout = New TimeSpan(0, 1, 0)
+        xBinding.HostNameComparisonMode = ServiceModel.HostNameComparisonMode.StrongWildcard
+        xBinding.MaxBufferPoolSize = 1572864
+        xBinding.MaxReceivedMessageSize = 6000000
 
         ' Transport mode needs an https address. Replies larger than MaxReceivedMessageSize
         ' fail.
-        eSecurity.Security.Mode = BasicHttpSecurityMode.Transport
-        eAddress = New EndpointAddress("https://fplm.example/interface/fplm_v20.asmx")
+        xBinding.Security.Mode = BasicHttpSecurityMode.Transport
+        xAddress = New EndpointAddress("https://fplm.example/interface/fplm_v20.asmx")
         ' The setting FPLM_SERVER points the client at another server.
         Dim cServer As String = Environment.GetEnvironmentVariable("FPLM_SERVER")
-        If cServer IsNot Nothing Then eAddress = New EndpointAddress(cServer)
+        If cServer IsNot Nothing Then xAddress = New EndpointAddress(cServer)
 
-        Return New FPLM.fplm_v10SoapClient(eSecurity, eAddress)
+        Return New FPLM.fplm_v10SoapClient(xBinding, xAddress)
 
     End Function
     Public Sub DocumentError(ByVal ex As Exception)

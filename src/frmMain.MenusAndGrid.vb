@@ -6,32 +6,32 @@ Partial Friend Class frmMain
     Friend WithEvents SaveFileDlg As System.Windows.Forms.SaveFileDialog
 
     Private Sub ExportToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExportToolStripMenuItem.Click
-        Dim xExport As String = ""
+        Dim cExport As String = ""
         ' An empty log exports nothing and no save dialog is shown.
         If FollowOnProt.RowCount = 0 Then Exit Sub
 
         For Each col As DataGridViewColumn In FollowOnProt.Columns
             ' Header row: each title is wrapped in double quotes and joined with ";", so columns
             ' "Zeit" and "Text" give "Zeit";"Text".
-            xExport &= IIf(xExport.Length = 0, "", ";") & Chr(34) & col.HeaderText & Chr(34)
+            cExport &= IIf(cExport.Length = 0, "", ";") & Chr(34) & col.HeaderText & Chr(34)
         Next
-        xExport += vbNewLine
+        cExport += vbNewLine
 
         For Each r As DataGridViewRow In FollowOnProt.Rows
-            Dim xLine As String = ""
+            Dim cLine As String = ""
             For Each col As DataGridViewColumn In FollowOnProt.Columns
                 ' Cells are read by column name, so every data line keeps the header's column
                 ' order.
-                xLine &= IIf(xLine.Length = 0, "", ";") & Chr(34) & r.Cells(col.Name).Value & Chr(34)
+                cLine &= IIf(cLine.Length = 0, "", ";") & Chr(34) & r.Cells(col.Name).Value & Chr(34)
             Next
-            xExport += xLine & vbNewLine
+            cExport += cLine & vbNewLine
         Next
 
         Try
             ' The file is only written after the user confirms; any write error ends in a message
             ' box and is not rethrown.
             If SaveFileDlg.ShowDialog(Me) = DialogResult.OK Then
-                IO.File.WriteAllText(SaveFileDlg.FileName, xExport)
+                IO.File.WriteAllText(SaveFileDlg.FileName, cExport)
             End If
         Catch ex As Exception
             MsgBox("Beim Speichern des Protokolls ist ein Fehler aufgetreten!", MsgBoxStyle.Critical, "Flugplan-Manager")
@@ -96,18 +96,18 @@ Partial Friend Class frmMain
         If e.RowIndex <> -1 Then
             ' 0 = nothing to do, 1 = show flight info, 2 = show flight info and open the
             ' departure/arrival tab.
-            Dim xAction As Integer
+            Dim nAction As Integer
             If FlightPlans.Columns(e.ColumnIndex).Name = "FPLInfo" Then
-                xAction = 1
+                nAction = 1
             ElseIf FlightPlans.Columns(e.ColumnIndex).Name = "SendDEPARR" Then
                 ' An empty Tag means no DEP/ARR message is possible for this flight.
                 If FlightPlans.Rows(e.RowIndex).Cells("SendDEPARR").Tag.ToString.Length > 0 Then
-                    xAction = 2
+                    nAction = 2
                 Else
                     MsgBox("Für diesen Flug kann momentan keine Start-/Landemeldung gesendet werden!", MsgBoxStyle.Information, "Flugplan-Manager")
                 End If
             End If
-            If xAction > 0 Then
+            If nAction > 0 Then
                 ' The row Tag is the flight key; it finds an already open form and indexes
                 ' xFlightList.
                 Dim xForm As frmFPLInfo = FindFlightForm(FlightPlans.Rows(e.RowIndex).Tag)
@@ -128,7 +128,7 @@ Partial Friend Class frmMain
                     xForm.Focus()
                 End If
 
-                If xAction = 2 Then
+                If nAction = 2 Then
                     'Depart/Arrival-Tab aufrufen
                     xForm.PrepFollowOn()
                 End If

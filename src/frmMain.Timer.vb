@@ -221,68 +221,68 @@ Partial Friend Class frmMain
 								End If
 
 								If FlightPlans.Columns.Contains("Status") Then
-									Dim mStatus As String = ""
+									Dim cStatus As String = ""
 
 									' DEP, ARR and CNL are checked before the follow-on messages,
 									' so they take priority over FLS, DLA and the slot states. An
-									' unlisted status leaves mStatus empty and clears the cell.
+									' unlisted status leaves cStatus empty and clears the cell.
 									If xFlight.Status = "ARR" Then
 										'Flug abgeschlossen
 										If xFlight.DiversionAerodrome.Length > 0 AndAlso xFlight.DiversionAerodrome <> cLocalICAO Then
-											mStatus = "Abgeschlossen, Ausweichlandung: " & xFlight.DiversionAerodrome
+											cStatus = "Abgeschlossen, Ausweichlandung: " & xFlight.DiversionAerodrome
 										Else
-											mStatus = "Abgeschlossen"
+											cStatus = "Abgeschlossen"
 										End If
 									ElseIf xFlight.Status = "CNL" Then
 										'Flug gestrichen
-										mStatus = "Gestrichen"
+										cStatus = "Gestrichen"
 									ElseIf xFlight.Status = "DEP" Then
 										'Flug aktiv
 										If xFlight.DiversionAerodrome.Length > 0 AndAlso xFlight.DiversionAerodrome <> cLocalICAO Then
-											mStatus = "Aktiv, Ausweichlandung: " & xFlight.DiversionAerodrome
+											cStatus = "Aktiv, Ausweichlandung: " & xFlight.DiversionAerodrome
 										ElseIf xFlight.FollowOnMsg = "ARR" Then
-											mStatus = "Landemeldung gesendet"
+											cStatus = "Landemeldung gesendet"
 										ElseIf xFlight.FollowOnMsg = "DIVARR" Then
-											mStatus = "Ausweichlandemeldung gesendet"
+											cStatus = "Ausweichlandemeldung gesendet"
 										Else
 											' ATA serves as the computed landing time here.
 											If ConvertTime(xFlight.ATA) < dSystemDateTime Then
-												mStatus = "Berechnete Landezeit erreicht"
+												cStatus = "Berechnete Landezeit erreicht"
 											Else
-												mStatus = "Aktiv"
+												cStatus = "Aktiv"
 											End If
 										End If
 									ElseIf xFlight.FollowOnMsg = "DEP" Then
 										'Startmeldung gesendet
-										mStatus = "Startmeldung gesendet"
+										cStatus = "Startmeldung gesendet"
 									ElseIf xFlight.FollowOnMsg = "DLA" Then
 										'Verspätungsmeldung angefordert
-										mStatus = "Verspätung angefordert"
+										cStatus = "Verspätung angefordert"
 									ElseIf xFlight.FollowOnMsg = "CNL" Then
 										'Streichungsmeldung angefordert
-										mStatus = "Streichung angefordert"
+										cStatus = "Streichung angefordert"
 									ElseIf xFlight.Status = "FLS" Then
 										'Flugplan unterdrückt
-										mStatus = "Inaktiv: " & xFlight.SuspensionStatus
+										cStatus = "Inaktiv: " & xFlight.SuspensionStatus
 									ElseIf xFlight.Status = "DLA" Then
 										'Flug verspätet
-										mStatus = "Flugplan verspätet"
+										cStatus = "Flugplan verspätet"
 									ElseIf xFlight.Status = "SAM" Then
 										'Abflugslot vergeben
-										mStatus = "Abflugslot vergeben"
+										cStatus = "Abflugslot vergeben"
 									ElseIf xFlight.Status = "SRM" Then
 										'Abflugslot verschoben
-										mStatus = "Abflugslot verschoben"
+										cStatus = "Abflugslot verschoben"
 									ElseIf xFlight.Status = "SLC" Then
 										'Abflugslot aufgehoben
-										mStatus = "Abflugslot aufgehoben"
+										cStatus = "Abflugslot aufgehoben"
 									ElseIf xFlight.Status = "FPL" Then
 										'Flugplan empfangen
-										mStatus = "Flugplan empfangen"
+										cStatus = "Flugplan empfangen"
 									End If
 
-									If mStatus <> FlightPlans.Rows(iScan).Cells("Status").Value Then
-										FlightPlans.Rows(iScan).Cells("Status").Value = mStatus
+									If cStatus <> FlightPlans.Rows(iScan).Cells("Status").Value Then
+										FlightPlans.Rows(iScan).Cells("Status").Value = cStatus
 									End If
 
 								End If

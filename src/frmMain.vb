@@ -516,13 +516,13 @@ Partial Friend Class frmMain
     Private Sub AktuelleSpaltenformatierungSpeichernToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AktuelleSpaltenformatierungSpeichernToolStripMenuItem.Click
         If cLicense Like "DEMO-*" Then Exit Sub
         Dim cInfo As String = ""
-        For Each cCol As DataGridViewColumn In FlightPlans.Columns
+        For Each xCol As DataGridViewColumn In FlightPlans.Columns
             ' SortCol, FPLInfo and SendDEPARR are never saved, and neither is any column with a
             ' negative DisplayIndex.
-            If Not (cCol.Name = "SortCol") AndAlso Not (cCol.Name = "FPLInfo") AndAlso Not (cCol.Name = "SendDEPARR") AndAlso cCol.DisplayIndex >= 0 Then
+            If Not (xCol.Name = "SortCol") AndAlso Not (xCol.Name = "FPLInfo") AndAlso Not (xCol.Name = "SendDEPARR") AndAlso xCol.DisplayIndex >= 0 Then
                 ' Each column adds Name/Width/DisplayIndex, joined by "|". For example, columns A
                 ' (width 60, position 0) and B (width 80, position 1) give "A/60/0|B/80/1".
-                cInfo = cInfo & IIf(cInfo.Length > 0, "|", "") & cCol.Name & "/" & cCol.Width & "/" & cCol.DisplayIndex
+                cInfo = cInfo & IIf(cInfo.Length > 0, "|", "") & xCol.Name & "/" & xCol.Width & "/" & xCol.DisplayIndex
             End If
         Next
         ' The layout is saved only if at least one column qualified and the layout differs from

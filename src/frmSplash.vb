@@ -40,7 +40,7 @@ Partial Friend Class frmSplash
 
     End Sub
 
-    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmSplash_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         lblDemo.Text = "Vielen Dank für Ihr Interesse am Flugplan-Manager. Die vorliegende Demo-Version simuliert alle wesentlichen Funktionen der Software." & vbNewLine & vbNewLine & "Bitte besuchen Sie auch unsere Webseite."
 
@@ -88,10 +88,10 @@ Partial Friend Class frmSplash
 
                 lblInfo.Text = "Programm-Information"
 
-                Dim aVer As FileVersionInfo
+                Dim xVer As FileVersionInfo
 
-                aVer = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
-                lblInfoVersion.Text = "Flugplan-Manager Version: " & aVer.FileMajorPart & "." & aVer.FileMinorPart & "." & aVer.FilePrivatePart & vbNewLine &
+                xVer = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location)
+                lblInfoVersion.Text = "Flugplan-Manager Version: " & xVer.FileMajorPart & "." & xVer.FileMinorPart & "." & xVer.FilePrivatePart & vbNewLine &
                                       "Lizenziert für: " & IIf(xParent.LocalICAO = "EDZZ", "DEMO", xParent.LocalICAO) & vbNewLine & vbNewLine &
                                       "Copyright " & Now.Year.ToString & " by skyline-systems Ltd." & vbNewLine &
                                       "Alle Rechte vorbehalten."

@@ -11,21 +11,21 @@ Module modSunEvent
     ''' </summary>
     Public Function SunRise(ByVal dDate As Date, ByVal nLat As Double,
                                          ByVal nlong As Double, ByVal lBegTwi As Boolean) As Date
-        Dim nTime As String
-        nTime = SunEvent(dDate.Year, dDate.Month, dDate.Day,
+        Dim cTime As String
+        cTime = SunEvent(dDate.Year, dDate.Month, dDate.Day,
                                    0, nlong, nLat, 1 + Math.Abs(CInt(lBegTwi)))
         ' With no rise that day, either because the sun stays below or because it only sets, the
         ' result is noon. Sun up all day gives midnight.
-        If nTime = "...." Or nTime = "----" Then
+        If cTime = "...." Or cTime = "----" Then
             SunRise = dDate.Date.AddHours(12)
-        ElseIf nTime = "****" Then
+        ElseIf cTime = "****" Then
             SunRise = dDate.Date
         Else
             ' An hour of 24 or a minute of 60 rolls over through AddHours and AddMinutes, so
             ' "0560" becomes 06:00 and "2400" becomes the next day's midnight.
             SunRise = dDate.Date.
-                AddHours(Val(Mid(nTime, 1, 2))).
-                AddMinutes(Val(Mid(nTime, 3, 2)))
+                AddHours(Val(Mid(cTime, 1, 2))).
+                AddMinutes(Val(Mid(cTime, 3, 2)))
         End If
     End Function
 
@@ -36,23 +36,23 @@ Module modSunEvent
 
     Public Function SunSet(ByVal dDate As Date, ByVal nLat As Double,
                                         ByVal nlong As Double, ByVal lEndTwi As Boolean) As Date
-        Dim mTime As String
-        mTime = SunEvent(dDate.Year, dDate.Month, dDate.Day,
+        Dim cTime As String
+        cTime = SunEvent(dDate.Year, dDate.Month, dDate.Day,
                                    0, nlong, nLat, -1 - Math.Abs(CInt(lEndTwi)))
-        If mTime = "...." Or mTime = "----" Then
+        If cTime = "...." Or cTime = "----" Then
             SunSet = dDate.Date.AddHours(12)
-        ElseIf mTime = "****" Then
+        ElseIf cTime = "****" Then
             ' Sun up all day gives 23:59:59 of the same day, the last second before midnight.
             SunSet = TimeSerial(23, 59, 59)
             SunSet = dDate.Date.AddHours(23).
                 AddMinutes(59).AddSeconds(59)
         Else
-            SunSet = TimeSerial(CInt(Val(Mid(mTime, 1, 2))),
-                    CInt(Val(Mid(mTime, 3, 2))),
+            SunSet = TimeSerial(CInt(Val(Mid(cTime, 1, 2))),
+                    CInt(Val(Mid(cTime, 3, 2))),
                     0)
             SunSet = dDate.Date.
-                    AddHours(Val(Mid(mTime, 1, 2))).
-                    AddMinutes(Val(Mid(mTime, 3, 2)))
+                    AddHours(Val(Mid(cTime, 1, 2))).
+                    AddMinutes(Val(Mid(cTime, 3, 2)))
         End If
     End Function
 
@@ -72,7 +72,7 @@ Module modSunEvent
         Dim result As String, sinAlt As Double
         Dim EventSearch As Integer
         Dim ZFlagRise As Integer, ZFlagSet As Integer
-        Dim ZVariante As String
+        Dim sNoEvent As String
         Dim h0 As Double, h1 As Double, h2 As Double, hSet As Double
         Dim quadr As Integer, x1 As Double, x2 As Double, xe As Double, ye As Double
         Dim sAbove As String, sBelow As String
@@ -81,7 +81,7 @@ Module modSunEvent
         deg2rad = 0.0174532925
         sAbove = "****"
         sBelow = "...."
-        ZVariante = "----"
+        sNoEvent = "----"
         ' Thresholds are stored as the sine of the altitude. The -0.833 degree value is the usual
         ' sunrise altitude; the others are civil, nautical and astronomical twilight. alt(0) and
         ' alt(5) are never set.
@@ -160,7 +160,7 @@ Module modSunEvent
                 End If
             Else
                 If EventType > 0 Then
-                    result = ZVariante
+                    result = sNoEvent
                 End If
             End If
 
@@ -170,7 +170,7 @@ Module modSunEvent
                 End If
             Else
                 If EventType < 0 Then
-                    result = ZVariante
+                    result = sNoEvent
                 End If
             End If
 
@@ -253,7 +253,7 @@ Module modSunEvent
     ''' </summary>
     Private Sub minisun(ByVal T As Double, ByRef ra As Double, ByRef dec As Double)
         Dim pi2 As Double, coseps As Double, sineps As Double, Mm As Double
-        Dim lm As Double, sinlm As Double, Sine As Double, Cose As Double, Y As Double, x As Double
+        Dim lm As Double, sinlm As Double, cosdec As Double, coslm As Double, Y As Double, sindec As Double
 
         pi2 = 6.283185307
         coseps = 0.91748
@@ -261,15 +261,14 @@ Module modSunEvent
         Mm = pi2 * frac(0.993133 + 99.997361 * T)
         lm = pi2 * frac(0.7859453 + Mm / pi2 + (6191.2 * T + (6893 * Math.Sin(Mm) + 72 * Math.Sin(2 * Mm))) / 1296000)
         sinlm = Math.Sin(lm)
-        Cose = Math.Cos(lm)
+        coslm = Math.Cos(lm)
         Y = coseps * sinlm
-        x = sineps * sinlm
-        ' This is the cosine of the declination, since x is its sine.
-        Sine = Math.Sqrt(1 - x * x)
-        dec = (360 / pi2) * Math.Atan(x / Sine)
+        sindec = sineps * sinlm
+        cosdec = Math.Sqrt(1 - sindec * sindec)
+        dec = (360 / pi2) * Math.Atan(sindec / cosdec)
         ' The half-angle form 2 * atan(y / (cos + r)) covers the full circle without quadrant
         ' checks, and 48 / pi2 converts it to hours.
-        ra = (48 / pi2) * Math.Atan(Y / (Cose + Sine))
+        ra = (48 / pi2) * Math.Atan(Y / (coslm + cosdec))
         If ra < 0 Then ra = ra + 24
 
     End Sub
