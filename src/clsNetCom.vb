@@ -55,9 +55,7 @@ Friend Class clsNetCom
     Private Function ValidateServerCertificate(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal sslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
         ' Accepts the certificate only when there are no policy errors: no name mismatch, no
         ' broken chain and no missing certificate.
-        Dim bRet As Boolean = (sslPolicyErrors = System.Net.Security.SslPolicyErrors.None)
-
-        Return bRet
+        Return (sslPolicyErrors = System.Net.Security.SslPolicyErrors.None)
     End Function
 
     Public Function Connect(ByVal cHost As String, ByVal nPort As Integer, Optional nAuth As AuthMethod = AuthMethod.AUTH_SSL) As Boolean

@@ -549,7 +549,7 @@ Friend Class clsSMTPClient
                                                 ' Send Plaintext as 8 Bit character encoding
                                                 ' -----------------------------------------------------------------
                                                 If Not xSSLNetCom.SendData("Content-Type: text/plain;") Then Exit Do
-                                                If Not xSSLNetCom.SendData(vbTab & "charset=" & Chr(34) & "iso-8859-1" & Chr(34)) Then Exit Do
+                                                If Not xSSLNetCom.SendData(vbTab & "charset=" & Chr(34) & CHAR_SET & Chr(34)) Then Exit Do
                                                 If Not xSSLNetCom.SendData("Content-Transfer-Encoding: 8bit") Then Exit Do
                                             End If
 
@@ -789,7 +789,7 @@ Friend Class clsSMTPClient
 
         cZufall = ""
         ' Only the first entry of a "|"-separated host list forms the domain part of the ID.
-        aServer = cSMTPHost.Split(CType("|"c, Char)) ' evtl. sind cSMTPHost-Parameter Ketten separiert mit Trennzeichen ("|")
+        aServer = cSMTPHost.Split("|"c) ' evtl. sind cSMTPHost-Parameter Ketten separiert mit Trennzeichen ("|")
 
         ' Als Key einen Zufallswert an Stamp anhängen
         Randomize()
@@ -912,7 +912,7 @@ Friend Class clsSMTPClient
             cResult = cResult & CODE_END
             ' Each further encoded word is folded onto a new header line starting with a tab,
             ' so the header stays one logical line.
-            If sIn.Length > 42 Then
+            If sIn.Length > nMaxLen Then
                 ' Wird mehr als eine Zeile verwendet, folgt nach CODE_END ein Umbruch mit WhiteSpace
                 sIn = sIn.Substring(nMaxLen)
                 cResult = cResult & vbCrLf & vbTab

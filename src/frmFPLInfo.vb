@@ -788,7 +788,7 @@ Friend Class frmFPLInfo
                     ' On success the window closes, so the groups are not re-enabled here.
                     Me.Close()
                 Else
-                    MsgBox("Meldung konnte nicht gesendet werden!" & vbCrLf & vbCrLf & CStr(xParent.AFTNClient.ErrorCode) & vbCrLf & xParent.AFTNClient.ErrorData, MsgBoxStyle.Critical, "Flugplan-Manager")
+                    MsgBox("Meldung konnte nicht gesendet werden!" & vbCrLf & vbCrLf & xParent.AFTNClient.ErrorCode & vbCrLf & xParent.AFTNClient.ErrorData, MsgBoxStyle.Critical, "Flugplan-Manager")
                     grpDEPARR.Enabled = True
                     If bIsEnabled Then
                         grpOtherFollowOn.Enabled = True

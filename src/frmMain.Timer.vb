@@ -194,14 +194,14 @@ Partial Friend Class frmMain
 													FlightPlans.Rows(iScan).Cells("CTOT").Style.SelectionForeColor = Color.Black
 													' The count runs to CTOT minus 5 plus one. At
 													' 11:50:00 with a CTOT of 12:00 it shows 6.
-													FlightPlans.Rows(iScan).Cells("CTOT").ToolTipText = "Frühester Abflug in " & CStr(DateDiff(DateInterval.Minute, SystemDateTime, ConvertTime(xFlight.CTOT).AddMinutes(-5)) + 1) & " Minuten"
+													FlightPlans.Rows(iScan).Cells("CTOT").ToolTipText = "Frühester Abflug in " & DateDiff(DateInterval.Minute, SystemDateTime, ConvertTime(xFlight.CTOT).AddMinutes(-5)) + 1 & " Minuten"
 												ElseIf SystemDateTime < ConvertTime(xFlight.CTOT).AddMinutes(-15) Then
 													'Red
 													FlightPlans.Rows(iScan).Cells("CTOT").Style.BackColor = Color.Red
 													FlightPlans.Rows(iScan).Cells("CTOT").Style.SelectionBackColor = Color.Red
 													FlightPlans.Rows(iScan).Cells("CTOT").Style.ForeColor = Color.Black
 													FlightPlans.Rows(iScan).Cells("CTOT").Style.SelectionForeColor = Color.Black
-													FlightPlans.Rows(iScan).Cells("CTOT").ToolTipText = "Frühester Abflug in " & CStr(DateDiff(DateInterval.Minute, SystemDateTime, ConvertTime(xFlight.CTOT).AddMinutes(-5)) + 1) & " Minuten"
+													FlightPlans.Rows(iScan).Cells("CTOT").ToolTipText = "Frühester Abflug in " & DateDiff(DateInterval.Minute, SystemDateTime, ConvertTime(xFlight.CTOT).AddMinutes(-5)) + 1 & " Minuten"
 												End If
 											Else
 												FlightPlans.Rows(iScan).Cells("CTOT").Style.BackColor = Color.Empty
@@ -316,7 +316,7 @@ Partial Friend Class frmMain
 			' before giving up.
 			While iScan < 5
 				Try
-					xReply = FPLQuery.InitializeRequest(cLicense, cLocalMAC, CStr(xFile.FileMajorPart) & "." & CStr(xFile.FileMinorPart) & "." & CStr(xFile.FilePrivatePart))
+					xReply = FPLQuery.InitializeRequest(cLicense, cLocalMAC, xFile.FileMajorPart & "." & xFile.FileMinorPart & "." & xFile.FilePrivatePart)
 					Exit While
 				Catch ex As Exception
 					iScan += 1

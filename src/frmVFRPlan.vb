@@ -105,9 +105,7 @@ Public Class frmVFRPlan
     End Sub
 
     Private Sub cmdSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSend.Click
-        Dim iDiff As Long
-        Dim DayFrom As DateTime
-        Dim newDate As DateTime
+        Dim dNewDate As DateTime
         lblInfo.Text = ""
         ' Validierungen
         If txtCallsign.Text.Length = 0 OrElse
@@ -137,17 +135,13 @@ Public Class frmVFRPlan
             Exit Sub
         Else
             ' The entered time is first placed on today's date in the displayed time zone.
-            DayFrom = xParent.SystemDateTime
-            DayFrom = DayFrom.Date
-            DayFrom = DayFrom.AddHours(CDbl(txtZeit_HH.Text))
-            newDate = DayFrom.AddMinutes(CDbl(txtZeit_MM.Text))
+            dNewDate = xParent.SystemDateTime.Date.AddHours(CDbl(txtZeit_HH.Text)).AddMinutes(CDbl(txtZeit_MM.Text))
             ' A time later than now is taken as yesterday, so a report just after midnight still
             ' works. For example, at 00:20 an entry of 23:50 gives yesterday 23:50, which is 30
             ' minutes ago. At 10:00 an entry of 10:30 becomes yesterday 10:30, 1410 minutes ago,
             ' and is rejected below.
-            If newDate > xParent.SystemDateTime Then newDate = newDate.AddDays(-1)
-            iDiff = Math.Abs(DateDiff(DateInterval.Minute, newDate, xParent.SystemDateTime))
-            If iDiff > 60 Then
+            If dNewDate > xParent.SystemDateTime Then dNewDate = dNewDate.AddDays(-1)
+            If Math.Abs(DateDiff(DateInterval.Minute, dNewDate, xParent.SystemDateTime)) > 60 Then
                 lblInfo.Text = "Die Zeit darf nicht in der Zukunft und nicht mehr als 60 Minuten in der Vergangenheit liegen!"
                 Exit Sub
             End If
@@ -156,8 +150,7 @@ Public Class frmVFRPlan
             If xParent.DispUTC = False Then
                 ' The window check above compares in the display time zone. Only after it passes
                 ' is a local time converted to UTC. UTC input is kept as entered.
-                DayFrom = DateTime.SpecifyKind(newDate, DateTimeKind.Local)
-                newDate = DayFrom.ToUniversalTime
+                dNewDate = DateTime.SpecifyKind(dNewDate, DateTimeKind.Local).ToUniversalTime
             End If
         End If
         ' The lock is released in Finally, so every path after it is acquired frees it, including
@@ -171,13 +164,13 @@ Public Class frmVFRPlan
                 xParent.AFTNClient.Clear_Data()
                 If cMeldungsart = "DEP" Then
                     xParent.AFTNClient.MessageType = clsAFTNMsg.MessageCode.MSG_DEP
-                    xParent.AFTNClient.ATOT = newDate
+                    xParent.AFTNClient.ATOT = dNewDate
                 ElseIf cMeldungsart = "ARR" Then
                     xParent.AFTNClient.MessageType = clsAFTNMsg.MessageCode.MSG_ARR
-                    xParent.AFTNClient.ATA = newDate
+                    xParent.AFTNClient.ATA = dNewDate
                 ElseIf cMeldungsart = "DIVARR" Then
                     xParent.AFTNClient.MessageType = clsAFTNMsg.MessageCode.MSG_DIVARR
-                    xParent.AFTNClient.ATA = newDate
+                    xParent.AFTNClient.ATA = dNewDate
                 Else
                     Me.Close()
                 End If
@@ -190,9 +183,9 @@ Public Class frmVFRPlan
                 If txtDestination.Text = "ZZZZ" Then xParent.AFTNClient.DestinationNonICAO = txtDestination_Lang.Text
                 ' The flight date comes from the converted value, so it is the UTC date. In UTC+1,
                 ' a local 00:30 becomes 23:30 UTC on the previous day.
-                xParent.AFTNClient.DateOfFlight = newDate.Date
+                xParent.AFTNClient.DateOfFlight = dNewDate.Date
                 If xParent.AFTNClient.SendMessage Then
-                    If xParent.WriteFollowOnProtocol(cMeldungsart, xParent.AFTNClient.Callsign, xParent.AFTNClient.Departure, "N/A", xParent.AFTNClient.Destination, "N/A", newDate, newDate.Date, "N/A", xParent.AFTNClient.MessageID) = False Then
+                    If xParent.WriteFollowOnProtocol(cMeldungsart, xParent.AFTNClient.Callsign, xParent.AFTNClient.Departure, "N/A", xParent.AFTNClient.Destination, "N/A", dNewDate, dNewDate.Date, "N/A", xParent.AFTNClient.MessageID) = False Then
                         MsgBox("Protokoll nicht an Server gemeldet.", MsgBoxStyle.Critical, "Flugplan-Manager")
                     End If
                 Else

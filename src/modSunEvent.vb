@@ -43,13 +43,9 @@ Module modSunEvent
             SunSet = dDate.Date.AddHours(12)
         ElseIf cTime = "****" Then
             ' Sun up all day gives 23:59:59 of the same day, the last second before midnight.
-            SunSet = TimeSerial(23, 59, 59)
             SunSet = dDate.Date.AddHours(23).
                 AddMinutes(59).AddSeconds(59)
         Else
-            SunSet = TimeSerial(CInt(Val(Mid(cTime, 1, 2))),
-                    CInt(Val(Mid(cTime, 3, 2))),
-                    0)
             SunSet = dDate.Date.
                     AddHours(Val(Mid(cTime, 1, 2))).
                     AddMinutes(Val(Mid(cTime, 3, 2)))
