@@ -99,8 +99,9 @@ Partial Friend Class frmMain
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         FlightLOCK = New Object : TimerLOCK = New Object : AftnLOCK = New Object
         xFlightList = New Dictionary(Of String, FPLM.QueryResultFM_Flight)
-        ' Ticks every second for the clock label; InitForm_Final starts it.
-        aTimer = New Timers.Timer(1000)
+        ' Ticks every second for the clock label; InitForm_Final starts it. The ticks run on the
+        ' UI thread, as the grid cells they write may only be touched there.
+        aTimer = New Timers.Timer(1000) With {.SynchronizingObject = Me}
         cNewPasswort = ""
         ' The same defaults as the checked menu items: Nur aktive FPL, Kein Länderfilter,
         ' Alternates einblenden.

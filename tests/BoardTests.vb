@@ -29,6 +29,9 @@ Public Class BoardTests
     <Fact>
     Public Sub BoardShowsActiveFlightsAndFollowsChanges()
         Dim xMain As frmMain = StartDemo()
+        ' The clock tick writes its cells on the UI thread; Mono's grid breaks on writes from others.
+        Dim bOtherThread As Boolean
+        OnUI(xMain, Sub() AddHandler xMain.FlightPlans.CellValueChanged, Sub() bOtherThread = bOtherThread OrElse xMain.InvokeRequired)
         Assert.Equal({"1001", "1002", "1003", "1004", "1005", "1006", "1007", "1008", "1011", "1012", "1013"}, Entries(xMain))
         WaitFor(Function() CStr(Cell(xMain, "1001", "Status").Value) <> "")
         Assert.Equal("Abflugslot vergeben", Cell(xMain, "1001", "Status").Value)
@@ -50,6 +53,7 @@ Public Class BoardTests
         WaitFor(Function() CStr(Cell(xMain, "1001", "Status").Value) = "Startmeldung gesendet")
         Assert.Equal(Color.LightGray, OnUI(xMain, Function() Row(xMain, "1001").DefaultCellStyle.BackColor))
         Assert.Equal("Abflugslot vergeben", Cell(xMain, "1002", "Status").Value)
+        Assert.False(bOtherThread)
     End Sub
 
     <Fact>
